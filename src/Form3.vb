@@ -440,7 +440,7 @@ L1:
         If My.Application.CommandLineArgs.Count <> 0 Then
 
             ' The first argument is a shortcut dropped onto the program. Its file name is appended
-            ' to Root.ini and its full path is stored under Links in Link.ini. End then stops the
+            ' to Root.ini and its full path is stored under Links in link.ini. End then stops the
             ' process before any menu is built, so the entry only appears on the next start.
             Dim str = My.Application.CommandLineArgs(0)
             If str IsNot Nothing Then
@@ -451,7 +451,7 @@ L1:
 
                     sw.WriteLine(sctmp)
                 End Using
-                WriteINI("Links", sctmp, str, "Link.ini")
+                WriteINI("Links", sctmp, str, "link.ini")
                 MsgBox(str & vbCrLf & "已添加到主菜单文件,重启程序生效！", , Nothing)
                 End
             End If
