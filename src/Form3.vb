@@ -389,6 +389,11 @@ L1:
         Dim menuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         '退出
         If menuItem.Text = "退出" Then
+            ' The tray icon goes first, and SetFrm, if it was opened, closes instead of hiding
+            ' (saving the font size) while Form3 is still alive.
+            NotifyIcon1.Visible = False
+            ReLoadData = True
+            If Application.OpenForms("SetFrm") IsNot Nothing Then SetFrm.Close()
             Close()
             Application.Exit()
             Exit Sub

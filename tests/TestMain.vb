@@ -69,6 +69,9 @@ Public Module TestMain
         My.Forms.sortfrm = Nothing
         My.Forms.SetFrm = Nothing
         My.Forms.Form4 = Nothing
+        For Each tray As Form3 In Application.OpenForms.OfType(Of Form3).ToList()
+            tray.NotifyIcon1.Visible = False
+        Next
         My.Forms.Form3 = Nothing
         menuX.Clear()
         menuLink.Clear()

@@ -14,4 +14,12 @@ Public Module TrayMenuTests
         Assert.Equal(12.0F, Form3.ContextMenuStrip1.Font.Size)
         Assert.True(Form3.NotifyIcon1.Visible)
     End Sub
+
+    Public Sub ExitEndsTheProgramAndKeepsTheFontSize()
+        WriteFile("Root.ini", "A")
+        Assert.True(RunProgram("exit"), "退出 left the process running")
+        WriteFile("data.w", "[Set]", "FontSize=20")
+        Assert.True(RunProgram("settings"), "退出 after 设置 left the process running")
+        Assert.Equal("21", ReadStrFromINI("Set", "FontSize", "data.w"))
+    End Sub
 End Module
