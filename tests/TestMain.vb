@@ -66,6 +66,22 @@ Public Module TestMain
 
     ''' <summary>Disposes the forms, clears the program-wide state and deletes the data files.</summary>
     Public Sub Reset()
+        CloseAll()
+        For Each name As String In {"Root.ini", "Secondary.ini", "link.ini", "data.w"}
+            File.Delete(Path.Combine(Folder, name))
+        Next
+        Messages.Clear()
+        AnswerCancel = False
+        Pending = Nothing
+    End Sub
+
+    ''' <summary>Starts the tray menu anew from the files, as a new start of the program does.</summary>
+    Public Sub Restart()
+        CloseAll()
+        Form3.Show()
+    End Sub
+
+    Private Sub CloseAll()
         My.Forms.sortfrm = Nothing
         My.Forms.SetFrm = Nothing
         My.Forms.Form4 = Nothing
@@ -77,12 +93,6 @@ Public Module TestMain
         menuLink.Clear()
         sortMenu = False
         ReLoadData = False
-        For Each name As String In {"Root.ini", "Secondary.ini", "link.ini", "data.w"}
-            File.Delete(Path.Combine(Folder, name))
-        Next
-        Messages.Clear()
-        AnswerCancel = False
-        Pending = Nothing
     End Sub
 
     Public Sub WriteFile(name As String, ParamArray lines As String())
@@ -113,6 +123,19 @@ Public Module TestMain
     ''' <summary>Opens the settings window through the tray menu's 设置.</summary>
     Public Sub OpenSettings()
         Form3.ContextMenuStrip1.Items("设置").PerformClick()
+    End Sub
+
+    ''' <summary>Picks a main entry in SetFrm's list and, when given, one of its sub entries.</summary>
+    Public Sub Pick(main As String, Optional subName As String = Nothing)
+        SetFrm.ComboBox1.SelectedIndex = SetFrm.ComboBox1.Items.IndexOf(main)
+        If subName IsNot Nothing Then SetFrm.ComboBox2.SelectedIndex = SetFrm.ComboBox2.Items.IndexOf(subName)
+    End Sub
+
+    ''' <summary>Types SetFrm's main name, sub name and path.</summary>
+    Public Sub Fill(main As String, subName As String, linkPath As String)
+        SetFrm.TextBox1.Text = main
+        SetFrm.TextBox2.Text = subName
+        SetFrm.TextBox3.Text = linkPath
     End Sub
 
     ''' <summary>Raises a control event that only a user's mouse or keyboard raises, through its On... method.</summary>

@@ -15,6 +15,61 @@ Public Module TrayMenuTests
         Assert.True(Form3.NotifyIcon1.Visible)
     End Sub
 
+    Public Sub StartFallsBackOnMissingOrBadData()
+        WriteFile("data.w", "[Set]", "Pixel=30", "FontSize=40")
+        Form3.Show()
+
+        Assert.Equal("设置|退出", Shape())
+        Assert.Equal(New Size(16, 16), Form3.ContextMenuStrip1.ImageScalingSize)
+        Assert.True(zoomPng)
+        Assert.NotEqual(40.0F, Form3.ContextMenuStrip1.Font.Size)
+    End Sub
+
+    Public Sub StartWithAPathAddsItToTheMenuFiles()
+        WriteFile("Root.ini", "A")
+        Dim dropped As String = Path.Combine(Folder, "note.txt")
+
+        Assert.True(RunProgram("start", dropped))
+        Assert.Equal("A,note.txt", ReadFile("Root.ini"))
+        Assert.Equal("[Links],note.txt=" & dropped, ReadFile("link.ini"))
+    End Sub
+
+    ''' <summary>Writes a script that leaves ran.txt in the program folder, and returns whether it ran.</summary>
+    Private Function Ran(click As Action) As Boolean
+        File.Delete(Path.Combine(Folder, "ran.txt"))
+        File.WriteAllText(Path.Combine(Folder, "run.sh"), "#!/bin/sh" & vbLf & "touch ""$(dirname ""$0"")/ran.txt""" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(Folder, "run.sh") & """").WaitForExit()
+        click()
+        Dim waited As Stopwatch = Stopwatch.StartNew()
+        Do Until File.Exists(Path.Combine(Folder, "ran.txt")) OrElse waited.ElapsedMilliseconds > 5000
+            Threading.Thread.Sleep(50)
+        Loop
+        Return File.Exists(Path.Combine(Folder, "ran.txt"))
+    End Function
+
+    Public Sub ClickStartsTheEntrysLink()
+        StartMenu({"A"}, {}, {"A=" & Path.Combine(Folder, "run.sh")})
+
+        Assert.True(Ran(Sub() Form3.ContextMenuStrip1.Items("A").PerformClick()))
+    End Sub
+
+    Public Sub ClickTakesARelativeLinkInTheProgramFolderAndWarnsWithoutOne()
+        StartMenu({"A", "B"}, {}, {"A=run.sh"})
+
+        Assert.True(Ran(Sub() Form3.ContextMenuStrip1.Items("A").PerformClick()))
+        Form3.ContextMenuStrip1.Items("B").PerformClick()
+        Assert.Equal({"路径不存在"}, Messages)
+    End Sub
+
+    Public Sub SettingsOpensCentredWithTheUserEntries()
+        StartMenu({"A", "-", "B"}, {}, {})
+        OpenSettings()
+
+        Assert.True(SetFrm.Visible)
+        Assert.Equal({"A", "-", "B"}, SetFrm.ComboBox1.Items.Cast(Of String))
+        Assert.Equal(New Point(CInt((Screen.PrimaryScreen.Bounds.Width - SetFrm.Width) / 2), CInt((Screen.PrimaryScreen.Bounds.Height - SetFrm.Height) / 2)), SetFrm.Location)
+    End Sub
+
     Public Sub ExitEndsTheProgramAndKeepsTheFontSize()
         WriteFile("Root.ini", "A")
         Assert.True(RunProgram("exit"), "退出 left the process running")
