@@ -137,10 +137,11 @@ Public Class sortfrm
 
     ''' <summary>
     ''' Ends the sort mode and closes SetFrm, so that the next 设置 lists the new order and names.
+    ''' SetFrm is closed once this dialog's modal loop is over, as a disabled form does not close.
     ''' </summary>
     Private Sub sortfrm_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
         sortMenu = False
         ReLoadData = True
-        SetFrm.Close()
+        SetFrm.BeginInvoke(New MethodInvoker(AddressOf SetFrm.Close))
     End Sub
 End Class

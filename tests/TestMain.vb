@@ -25,9 +25,15 @@ Public Module TestMain
             Return
         Next
         If Pending IsNot Nothing Then
+            ' A timer of its own, so that this one still answers the message boxes that the step shows.
             Dim stepNow As Action = Pending
+            Dim once As New Timer With {.Interval = 1}
             Pending = Nothing
-            stepNow()
+            AddHandler once.Tick, Sub()
+                                      once.Dispose()
+                                      stepNow()
+                                  End Sub
+            once.Start()
         ElseIf ChildMode IsNot Nothing AndAlso Form3.ContextMenuStrip1.Items.ContainsKey("退出") Then
             If ChildMode = "settings" Then
                 Form3.ContextMenuStrip1.Items("设置").PerformClick()
