@@ -1,10 +1,11 @@
 #!/usr/bin/env bash
 # stubs/start.sh: a stand-in for the Windows desktop that WMENU expects. It builds the program
-# when it is not built; when no display is set, it starts Xvfb with trayer as the notification
-# area; it makes the registry key that every Windows has and the 开机自启动 box writes to
-# (HKCU\Software\Microsoft\Windows\CurrentVersion\Run, in Mono's registry); then it runs WMENU.exe
-# under Mono with MONO_IOMAP=all (for the code's backslash paths such as image\x.png), passing
-# on its arguments: a path argument adds that file to the menu, as a shortcut dropped on it does.
+# when it is not built; when no display is set, it starts Xvfb with openbox as the window
+# manager (title bars to move and close windows) and trayer as the notification area; it makes
+# the registry key that every Windows has and the 开机自启动 box writes to
+# (HKCU\Software\Microsoft\Windows\CurrentVersion\Run, in Mono's registry); then it runs
+# WMENU.exe under Mono with MONO_IOMAP=all (for the code's backslash paths such as image\x.png),
+# passing on its arguments: a path argument adds that file to the menu, as a dropped shortcut does.
 set -e
 root="$(cd "$(dirname "$0")/.." && pwd)"
 exe="$root/src/bin/Debug/net48/WMENU.exe"
@@ -16,9 +17,11 @@ if [ -z "${DISPLAY:-}" ]; then
   Xvfb "$DISPLAY" -screen 0 1280x1024x24 >/dev/null 2>&1 &
   xvfb=$!
   sleep 1
+  openbox >/dev/null 2>&1 &
+  wm=$!
   trayer --edge bottom --align right --widthtype pixel --width 200 --heighttype pixel --height 32 >/dev/null 2>&1 &
   tray=$!
-  trap 'kill $tray $xvfb 2>/dev/null' EXIT
+  trap 'kill $tray $wm $xvfb 2>/dev/null' EXIT
   echo "WMENU runs on display $DISPLAY; its tray icon is at the bottom right."
 fi
 mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
