@@ -65,9 +65,8 @@ Public Module Module1
     End Function
 
     Public Function ReadStrFromINI(section As String, key As String, file As String) As String
-        Dim value As String = ""
-        ReadSection(file, section).TryGetValue(key, value)
-        Return value
+        Dim value As String = Nothing
+        Return If(ReadSection(file, section).TryGetValue(key, value), value, "")
     End Function
 
     Public Function ReadIntFromINI(section As String, key As String, defaultValue As Integer, file As String) As Integer
