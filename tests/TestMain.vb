@@ -14,7 +14,7 @@ Public Module TestMain
     Public AnswerCancel As Boolean
     ''' <summary>A step to run on the next tick, such as the work inside a modal dialog.</summary>
     Public Pending As Action
-    ''' <summary>In a child process: "settings" opens 设置 and 增大字号 before 退出; "exit" only 退出.</summary>
+    ''' <summary>In a child process: "settings" opens 设置 and 增大字号 before 退出; any other mode clicks 退出 once the menu is built.</summary>
     Private ChildMode As String
     Private WithEvents Answerer As New Timer With {.Interval = 20}
 
