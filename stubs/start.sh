@@ -21,7 +21,7 @@ if [ -z "${DISPLAY:-}" ]; then
   wm=$!
   trayer --edge bottom --align right --widthtype pixel --width 200 --heighttype pixel --height 32 >/dev/null 2>&1 &
   tray=$!
-  trap 'kill $tray $wm $xvfb 2>/dev/null' EXIT
+  trap 'kill $tray $wm 2>/dev/null; sleep 0.5; kill $xvfb 2>/dev/null' EXIT
   echo "WMENU runs on display $DISPLAY; its tray icon is at the bottom right."
 fi
 mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
