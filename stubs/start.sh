@@ -6,6 +6,7 @@
 # (HKCU\Software\Microsoft\Windows\CurrentVersion\Run, in Mono's registry); then it runs
 # WMENU.exe under Mono with MONO_IOMAP=all (for the code's backslash paths such as image\x.png),
 # passing on its arguments: a path argument adds that file to the menu, as a dropped shortcut does.
+# stubs/fonts.conf gives Windows' default form font a stand-in of close metrics.
 set -e
 root="$(cd "$(dirname "$0")/.." && pwd)"
 exe="$root/src/bin/Debug/net48/WMENU.exe"
@@ -24,5 +25,6 @@ if [ -z "${DISPLAY:-}" ]; then
   trap 'kill $tray $wm 2>/dev/null; sleep 0.5; kill $xvfb 2>/dev/null' EXIT
   echo "WMENU runs on display $DISPLAY; its tray icon is at the bottom right."
 fi
+export FONTCONFIG_FILE="${FONTCONFIG_FILE:-$root/stubs/fonts.conf}"
 mkdir -p ~/.mono/registry/CurrentUser/software/microsoft/windows/currentversion/run
 MONO_IOMAP=all mono "$exe" "$@"
