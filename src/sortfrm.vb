@@ -89,16 +89,15 @@ Public Class sortfrm
             MsgBox("菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
+        Dim taken As Boolean = newName = "-"
         For Each item As ToolStripItem In Form3.ContextMenuStrip1.Items
-            Dim taken As Boolean = newName = "-" OrElse item.Name = newName
-            If TypeOf item Is ToolStripMenuItem Then
-                taken = taken OrElse CType(item, ToolStripMenuItem).DropDownItems.ContainsKey(newName)
-            End If
-            If taken Then
-                MsgBox("菜单名称已被占用，请重新命名！", MsgBoxStyle.Critical)
-                Exit Sub
-            End If
+            taken = taken OrElse item.Name = newName OrElse (TypeOf item Is ToolStripMenuItem AndAlso
+                CType(item, ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Any(Function(s) s.Name = newName))
         Next
+        If taken Then
+            MsgBox("菜单名称已被占用，请重新命名！", MsgBoxStyle.Critical)
+            Exit Sub
+        End If
 
         Dim i As Integer = lst.SelectedIndex
         Dim oldName As String = lst.Text
