@@ -575,7 +575,7 @@ L1:
     End Sub
 
     '写入Secondary.ini
-    Private Sub WriteSecondini()
+    Friend Sub WriteSecondini()
 
         Using sw As StreamWriter = New StreamWriter(System.IO.Path.Combine(Application.StartupPath, "Secondary.ini"), False, Encoding.Default)
 

@@ -223,7 +223,7 @@ Public Class SetFrm
     ''' name must be unique across the whole menu. Top-level separators are skipped, but sub-level
     ''' separators named "-" still match, which is why callers exempt "-" first.
     ''' </summary>
-    Private Function haveMenu(ByVal text As String) As Boolean
+    Friend Function haveMenu(ByVal text As String) As Boolean
         Dim i As Integer
         For Each menuItem As ToolStripItem In Form3.ContextMenuStrip1.Items
             If TypeOf menuItem Is ToolStripMenuItem Then

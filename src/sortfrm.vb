@@ -89,12 +89,7 @@ Public Class sortfrm
             MsgBox("菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        Dim taken As Boolean = newName = "-"
-        For Each item As ToolStripItem In Form3.ContextMenuStrip1.Items
-            taken = taken OrElse item.Name = newName OrElse (TypeOf item Is ToolStripMenuItem AndAlso
-                CType(item, ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Any(Function(s) s.Name = newName))
-        Next
-        If taken Then
+        If newName = "-" OrElse SetFrm.haveMenu(newName) Then
             MsgBox("菜单名称已被占用，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -125,9 +120,7 @@ Public Class sortfrm
                 menuX.Add(item.Name, String.Join("|", CType(item, ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Select(Function(s) s.Name)))
             End If
         Next
-        Dim secondary As New List(Of String) From {"[Menu]"}
-        secondary.AddRange(menuX.Select(Function(kvp) kvp.Key & "=" & kvp.Value))
-        File.WriteAllLines(Path.Combine(Application.StartupPath, "Secondary.ini"), secondary, Encoding.Default)
+        Form3.WriteSecondini()
         Form3.ModifyLink()
         Dim links As New List(Of String) From {"[Links]"}
         links.AddRange(menuLink.Select(Function(kvp) kvp.Key & "=" & kvp.Value))
