@@ -12,7 +12,12 @@ Public Class Form3
         Try
 
             Using fs As FileStream = New FileStream(path, FileMode.Open, FileAccess.Read)
-                Dim loadedImage = Image.FromStream(fs)
+                ' GDI+ reads from the stream for the life of the image, so it gets a copy in memory
+                ' that stays open, and the file is closed.
+                Dim ms As New MemoryStream()
+                fs.CopyTo(ms)
+                ms.Position = 0
+                Dim loadedImage = Image.FromStream(ms)
                 fs.Close()
                 fs.Dispose()
                 Return loadedImage
@@ -139,8 +144,8 @@ Public Class Form3
                     Dim tmp = mkey.Split("|"c)
                     Dim lszx As List(Of String) = mlist(tmp)
                     ' The cleaned but untruncated list is stored back into menuX. Only the menu
-                    ' text below is cut to 20 characters, and the item Name that later selects its
-                    ' link is cut too.
+                    ' text below is cut to 20 characters; the item Name that later selects its link
+                    ' keeps the whole name.
                     menuX.Item(menuItem.Name) = String.Join("|", lszx)
 
                     For i As Integer = 0 To lszx.Count - 1
@@ -150,13 +155,14 @@ Public Class Form3
 
                             menuItem.DropDown.Items.Add(sep)
                         Else
-                            If lszx.Item(i).Length > 20 Then
-                                lszx.Item(i) = lszx.Item(i).Substring(0, 20)
+                            Dim subText As String = lszx.Item(i)
+                            If subText.Length > 20 Then
+                                subText = subText.Substring(0, 20)
                             End If
-                            Dim subMenuItem As ToolStripMenuItem = New ToolStripMenuItem(lszx.Item(i))
+                            Dim subMenuItem As ToolStripMenuItem = New ToolStripMenuItem(subText)
                             subMenuItem.Name = lszx.Item(i)
 
-                            subMenuItem.Text = lszx.Item(i)
+                            subMenuItem.Text = subText
                             menuItem.DropDown.Items.Add(subMenuItem)
 
 
@@ -195,23 +201,23 @@ Public Class Form3
             If TypeOf item Is ToolStripMenuItem Then
                 Dim menuItem As ToolStripMenuItem = CType(item, ToolStripMenuItem)
                 If Not menuItem.HasDropDownItems Then
-                    If menuLink.ContainsKey(menuItem.Text) Then
-                        ' Dictionary.Add throws if the same text appears twice across the menu.
-                        lst.Add(menuItem.Text, menuLink.Item(menuItem.Text))
+                    If menuLink.ContainsKey(menuItem.Name) Then
+                        ' An entry that stands twice in the menu keeps its one link.
+                        lst(menuItem.Name) = menuLink.Item(menuItem.Name)
                     End If
 
                 Else
                     Dim subMenuItem As ToolStripMenuItem = CType(item, ToolStripMenuItem)
                     For Each subItem As ToolStripItem In subMenuItem.DropDownItems
-                        If menuLink.ContainsKey(subItem.Text) Then
-                            lst.Add(subItem.Text, menuLink.Item(subItem.Text))
+                        If menuLink.ContainsKey(subItem.Name) Then
+                            lst(subItem.Name) = menuLink.Item(subItem.Name)
                         End If
                     Next
                 End If
             End If
         Next
         menuLink.Clear()
-        ' After this, menuLink holds only links whose key matches an item text now in the menu.
+        ' After this, menuLink holds only links whose key matches an item name now in the menu.
         menuLink = lst
     End Sub
 
@@ -512,7 +518,7 @@ L1:
             For i As Integer = 0 To main.Count - 1
                 If Not main(i) = "-" Then
                     If ltmp.ContainsKey(main(i)) Then
-                        menuX.Add(main(i), ltmp(main(i)))
+                        menuX(main(i)) = ltmp(main(i))
                     End If
                 End If
             Next

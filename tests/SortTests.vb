@@ -1,14 +1,20 @@
 ''' <summary>排序与改名 (sortfrm), opened from SetFrm as the program does.</summary>
 Public Module SortTests
     ''' <summary>Opens sortfrm through SetFrm's 排序与改名 and plays the steps while it is modal.</summary>
-    Private Sub InSortDialog(steps As Action)
-        StartMenu({"A", "-", "B"}, {"A=x|y"}, {"x=/p/x", "B=/p/b"})
+    Private Sub InSortDialog(steps As Action, Optional root As String() = Nothing, Optional secondary As String() = Nothing)
+        StartMenu(If(root, {"A", "-", "B"}), If(secondary, {"A=x|y"}), {"x=/p/x", "B=/p/b"})
         OpenSettings()
+        Dim failure As Exception = Nothing
         Pending = Sub()
-                      steps()
+                      Try
+                          steps()
+                      Catch ex As Exception
+                          failure = ex
+                      End Try
                       sortfrm.Close()
                   End Sub
         SetFrm.Button2.PerformClick()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 
     Public Sub SortMovesAndRenamesMainsAndSubs()
@@ -39,6 +45,15 @@ Public Module SortTests
         Assert.Equal("/p/b", menuLink("C"))
         OpenSettings()
         Assert.Equal({"A", "C", "-"}, SetFrm.ComboBox1.Items.Cast(Of String))
+
+        ' The same sub entry under two mains, as Secondary.ini may hold it.
+        Reset()
+        InSortDialog(Sub()
+                         sortfrm.ListBox1.SelectedIndex = 0
+                         sortfrm.Button2.PerformClick()
+                     End Sub, {"A", "B"}, {"A=x", "B=x"})
+        Assert.Equal("B(x)|A(x)|设置|退出", Shape())
+        Assert.Equal("[Links],x=/p/x", ReadFile("link.ini"))
     End Sub
 
     Public Sub SortRefusesBadNamesAndKeepsTheEnds()

@@ -23,6 +23,12 @@ Public Module TrayMenuTests
         Assert.Equal(New Size(16, 16), Form3.ContextMenuStrip1.ImageScalingSize)
         Assert.True(zoomPng)
         Assert.NotEqual(40.0F, Form3.ContextMenuStrip1.Font.Size)
+
+        ' A file dropped on the program twice stands twice in Root.ini.
+        WriteFile("Root.ini", "A", "A")
+        WriteFile("Secondary.ini", "[Menu]", "A=x")
+        Restart()
+        Assert.Equal("A(x)|A(x)|设置|退出", Shape())
     End Sub
 
     Public Sub StartWithAPathAddsItToTheMenuFiles()
@@ -48,9 +54,11 @@ Public Module TrayMenuTests
     End Function
 
     Public Sub ClickStartsTheEntrysLink()
-        StartMenu({"A"}, {}, {"A=" & Path.Combine(Folder, "run.sh")})
+        Dim longName As String = New String("s"c, 25)
+        StartMenu({"A", "B"}, {"B=" & longName}, {"A=" & Path.Combine(Folder, "run.sh"), longName & "=" & Path.Combine(Folder, "run.sh")})
 
         Assert.True(Ran(Sub() Form3.ContextMenuStrip1.Items("A").PerformClick()))
+        Assert.True(Ran(Sub() CType(Form3.ContextMenuStrip1.Items("B"), ToolStripMenuItem).DropDownItems(0).PerformClick()), "a sub entry of over 20 characters")
     End Sub
 
     Public Sub ClickTakesARelativeLinkInTheProgramFolderAndWarnsWithoutOne()
