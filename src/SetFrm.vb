@@ -33,8 +33,8 @@ Public Class SetFrm
     End Sub
 
     Private Sub LB_DragEnter(sender As Object, e As DragEventArgs) Handles LB.DragEnter
-        ' Every drag is accepted as a link, whatever its data.
-        e.Effect = DragDropEffects.Link
+        ' Only dropped files are accepted, as a link.
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Link
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles AddMenu.Click
@@ -60,8 +60,9 @@ Public Class SetFrm
             Exit Sub
         End If
         ' A taken main name is only an error when no sub name is given, because adding a sub under
-        ' an existing main is allowed. "-" may repeat because it marks a separator.
-        If Not mainMenu = "-" AndAlso secondMenu = "" AndAlso haveMenu(mainMenu) Then
+        ' an existing main is allowed; a name that a sub entry holds is always taken. "-" may repeat
+        ' because it marks a separator.
+        If Not mainMenu = "-" AndAlso (secondMenu = "" OrElse getMenu(mainMenu) Is Nothing) AndAlso haveMenu(mainMenu) Then
             TextBox1.Select()
             TextBox1.SelectAll()
             MsgBox("主菜单名称已被占用，请重新命名！", MsgBoxStyle.Critical)
@@ -94,7 +95,7 @@ Public Class SetFrm
             sep.Name = "-"
             Form3.ContextMenuStrip1.Items.Insert(index, sep)
         Else
-            If haveMenu(mainMenu) = False Then
+            If mainMenu = "-" OrElse haveMenu(mainMenu) = False Then
                 If mainMenu = "-" Then
                     Dim sep As ToolStripSeparator = New ToolStripSeparator()
                     sep.Name = "-"
@@ -159,8 +160,8 @@ Public Class SetFrm
                     WriteSencondary()
 
                 End If
-                ' A main with a path and no sub becomes a clickable entry itself.
-                If Not secondMenu.Length > 0 AndAlso linkpath.Length > 0 Then
+                ' A main with a path and no sub becomes a clickable entry itself; a separator takes no path.
+                If Not secondMenu.Length > 0 AndAlso linkpath.Length > 0 AndAlso Not mainMenu = "-" Then
                     AddHandler getMenu(mainMenu).Click, AddressOf Form3.MenuItemClicked
                     WriteINI("Links", mainMenu, linkpath, "link.ini")
                     If Not menuLink.ContainsKey(mainMenu) Then
@@ -437,7 +438,8 @@ Public Class SetFrm
                         ComboBox2.Items.Remove(secondMenu)
                         TextBox2.Text = ""
                         i += 1
-                        If ComboBox2.Items.Count = 0 Then WriteINI("Links", secondMenu, Nothing, "link.ini")
+                        menuLink.Remove(secondMenu)
+                        WriteINI("Links", secondMenu, Nothing, "link.ini")
                         Exit For
                     End If
 
@@ -484,6 +486,11 @@ Public Class SetFrm
         Dim sl As Integer = ComboBox1.SelectedIndex
         With Form3.ContextMenuStrip1 '移除菜单
             menuX.Remove(ComboBox1.Text)
+            ' The links of the main and of its subs go with them.
+            For Each gone As String In ComboBox2.Items.Cast(Of String).Concat({mainMenu})
+                menuLink.Remove(gone)
+                WriteINI("Links", gone, Nothing, "link.ini")
+            Next
             ' The same index is removed from the menu and from ComboBox1. This only works while
             ' the two stay aligned.
             .Items.RemoveAt(sl)
@@ -639,7 +646,7 @@ Public Class SetFrm
             MsgBox("请输入新的菜单名称", MsgBoxStyle.Information)
             Exit Sub
         End If
-        If haveMenu(secondMenu) Then
+        If Not secondMenu = "-" AndAlso haveMenu(secondMenu) Then
             MsgBox("次级菜单名称已被占用，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -1009,6 +1016,7 @@ Public Class SetFrm
             Dim key As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("*\shell\WMENU", RegistryKeyPermissionCheck.ReadWriteSubTree)
             key.SetValue("", "添加到 WMENU主菜单文件")
             key.SetValue("icon", Application.ExecutablePath)
+            key.Close()
             Dim kmd As RegistryKey = Registry.ClassesRoot.CreateSubKey("*\shell\WMENU\command", RegistryKeyPermissionCheck.ReadWriteSubTree)
             kmd.SetValue("", """" & Application.ExecutablePath & """" & " " & """" & "%1" & """")
             kmd.Close()
@@ -1025,6 +1033,7 @@ Public Class SetFrm
             Dim key As RegistryKey = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Directory\shell\WMENU", RegistryKeyPermissionCheck.ReadWriteSubTree)
             key.SetValue("", "添加到 WMENU主菜单文件")
             key.SetValue("Icon", Application.ExecutablePath)
+            key.Close()
             Dim kmd As RegistryKey =
                 Registry.ClassesRoot.CreateSubKey("Directory\shell\WMENU\command", RegistryKeyPermissionCheck.ReadWriteSubTree)
             kmd.SetValue("", """" & Application.ExecutablePath & """" & " " & """" & "%1" & """")
@@ -1043,6 +1052,7 @@ Public Class SetFrm
             Dim key As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("*\shell")
             Dim hasKey As RegistryKey = key.OpenSubKey("WMENU")
             If Not IsNothing(hasKey) Then
+                hasKey.Close()
                 key.DeleteSubKeyTree("WMENU")
             End If
 
@@ -1051,6 +1061,7 @@ Public Class SetFrm
             Dim key2 As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Directory\shell")
             Dim hasKey2 As RegistryKey = key2.OpenSubKey("WMENU")
             If Not IsNothing(hasKey2) Then
+                hasKey2.Close()
                 key2.DeleteSubKeyTree("WMENU")
             End If
 

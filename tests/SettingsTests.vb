@@ -12,16 +12,16 @@ Public Module SettingsTests
     Public Sub CreateMenuAddsMainsSubsAndSeparators()
         StartMenu({"A"}, {}, {})
         OpenSettings()
-        For Each entry As String() In {({"M", "", "/p/m"}), ({"N", "s1", "/p/s1"}), ({"A", "s2", "/p/s2"}), ({"-", "", ""})}
+        For Each entry As String() In {({"M", "", "/p/m"}), ({"N", "s1", "/p/s1"}), ({"A", "s2", "/p/s2"}), ({"-", "", ""}), ({"-", "", "/p/sep"})}
             Fill(entry(0), entry(1), entry(2))
             SetFrm.AddMenu.PerformClick()
         Next
 
-        Assert.Equal("A(s2)|M|N(s1)|-|设置|退出", Shape())
-        Assert.Equal("A,M,N,-", ReadFile("Root.ini"))
+        Assert.Equal("A(s2)|M|N(s1)|-|-|设置|退出", Shape())
+        Assert.Equal("A,M,N,-,-", ReadFile("Root.ini"))
         Assert.Equal("[Menu],N=s1,A=s2", ReadFile("Secondary.ini"))
         Assert.Equal("[Links],M=/p/m,s1=/p/s1,s2=/p/s2", ReadFile("link.ini"))
-        Assert.Equal(Enumerable.Repeat("菜单已创建并保存！", 4), Messages)
+        Assert.Equal(Enumerable.Repeat("菜单已创建并保存！", 5), Messages)
     End Sub
 
     Public Sub CreateMenuRefusesBadNames()
@@ -34,6 +34,7 @@ Public Module SettingsTests
             {{"B", "", "/p"}, "主菜单名称已被占用，请重新命名！"},
             {{"A", "", "/p"}, "主菜单名称已被占用，请重新命名！"},
             {{"Q", "y", ""}, "次级菜单名称已被占用，请重新命名！"},
+            {{"x", "s", ""}, "主菜单名称已被占用，请重新命名！"},
             {{"-", "s", ""}, "主菜单名称为分隔符号，无法创建次级菜单"}}
         For Each refusal As KeyValuePair(Of String(), String) In refusals
             Messages.Clear()
