@@ -18,8 +18,6 @@ Public Class Form3
                 fs.CopyTo(ms)
                 ms.Position = 0
                 Dim loadedImage = Image.FromStream(ms)
-                fs.Close()
-                fs.Dispose()
                 Return loadedImage
             End Using
 
@@ -30,36 +28,20 @@ Public Class Form3
 
     '解释Root.ini
     Private Sub AddMainMenu()
-        Dim tmplst As String
-        Dim mindex As Integer
         Dim ConMenu As ContextMenuStrip = Me.ContextMenuStrip1
 
-        Dim lst As List(Of String) = New List(Of String)
-        lst = ReadiniFile("Root.ini")
+        Dim ini As List(Of String) = ReadiniFile("Root.ini")
         ' An empty Root.ini returns before main is cleared and before the file is rewritten.
-        If lst.Count = 0 Then
+        If ini.Count = 0 Then
             Exit Sub
         End If
-        Dim ini As List(Of String) = New List(Of String)
-        For Each am As String In lst
-            If am <> "-" Then
-                ini.Add(am)
-            Else
-
-                ini.Add(am)
-            End If
-
-        Next
         main.Clear()
         main.AddRange(ini)
-        Dim lt As Integer = ini.Count : mindex = 1
 
-        Do While mindex <= lt
-            tmplst = ini(mindex - 1)
+        For Each tmplst As String In ini
             If tmplst <> "-" Then
                 Dim rft As ToolStripMenuItem = New ToolStripMenuItem(tmplst)
                 rft.Name = tmplst
-                rft.Text = tmplst
 
                 ConMenu.Items.Add(rft)
             Else
@@ -68,10 +50,7 @@ Public Class Form3
                 sep.Name = tmplst
                 ConMenu.Items.Add(sep)
             End If
-            mindex += 1
-        Loop
-
-        Me.ContextMenuStrip1 = ConMenu
+        Next
 
         ' Root.ini is rewritten with exactly the lines just read, in the same order.
         Using sw As StreamWriter = New StreamWriter(System.IO.Path.Combine(Application.StartupPath, "Root.ini"), False, Encoding.Default)
@@ -98,7 +77,6 @@ Public Class Form3
         exit1.Name = "退出"
         ConMenu.Items.Add(exit1)
         AddHandler exit1.Click, AddressOf MenuItemClicked2
-        Me.ContextMenuStrip1 = ConMenu
     End Sub
 
     '添加一级菜单单击事件
@@ -161,8 +139,6 @@ Public Class Form3
                             End If
                             Dim subMenuItem As ToolStripMenuItem = New ToolStripMenuItem(subText)
                             subMenuItem.Name = lszx.Item(i)
-
-                            subMenuItem.Text = subText
                             menuItem.DropDown.Items.Add(subMenuItem)
 
 
@@ -171,8 +147,6 @@ Public Class Form3
                 End If
             End If
         Next
-
-        Me.ContextMenuStrip1 = ConMenu
 
     End Sub
 
@@ -207,8 +181,7 @@ Public Class Form3
                     End If
 
                 Else
-                    Dim subMenuItem As ToolStripMenuItem = CType(item, ToolStripMenuItem)
-                    For Each subItem As ToolStripItem In subMenuItem.DropDownItems
+                    For Each subItem As ToolStripItem In menuItem.DropDownItems
                         If menuLink.ContainsKey(subItem.Name) Then
                             lst(subItem.Name) = menuLink.Item(subItem.Name)
                         End If
@@ -344,18 +317,8 @@ Public Class Form3
                 StartFile(lktmp)
                 Exit Sub
             Else
-                ' A relative link is resolved against the program folder. Every branch starts the
-                ' same path.
+                ' A relative link is resolved against the program folder.
                 Dim efile As String = System.IO.Path.Combine(Application.StartupPath, lktmp)
-                If IO.File.Exists(efile) Then
-                    StartFile(efile)
-                    Exit Sub
-                End If
-
-                If IO.Directory.Exists(efile) Then
-                    StartFile(efile)
-                    Exit Sub
-                End If
                 StartFile(efile)
             End If
         End If
@@ -498,7 +461,7 @@ L1:
 
         ' With ZoomPicture=1 icons come from image\ and are scaled. Otherwise they come from a
         ' size folder, for example image24\ when Pixel is 24.
-        If ReadIntFromINI("Set", "ZoomPicture", "1", "data.w") = 1 Then
+        If ReadIntFromINI("Set", "ZoomPicture", 1, "data.w") = 1 Then
             zoomPng = True
         Else
             zoomPng = False
@@ -510,8 +473,7 @@ L1:
         '加载下级菜单
         If Me.ContextMenuStrip1.Items.Count > 0 Then
 
-            Dim ltmp As Dictionary(Of String, String) = New Dictionary(Of String, String)
-            ltmp = ReadiniX("Secondary.ini")
+            Dim ltmp As Dictionary(Of String, String) = ReadiniX("Secondary.ini")
             ' Only entries listed in Root.ini (separators skipped) take their sub list from
             ' Secondary.ini. AddMainMenu must fill main first. Sections for names not in Root.ini
             ' are not copied into menuX.
