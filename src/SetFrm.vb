@@ -184,10 +184,7 @@ Public Class SetFrm
     ''' A size outside 16..48 in steps of 4 leaves the item's image unchanged.
     ''' </summary>
     Private Sub AddPNG(ByVal i As ToolStripMenuItem)
-        Dim SIZEX As Integer
-
-        SIZEX = menuPngsize
-        Select Case SIZEX
+        Select Case menuPngsize
             Case 16
                 i.Image = My.Resources.Resource._16
             Case 20
@@ -214,10 +211,7 @@ Public Class SetFrm
     ''' Secondary.ini.
     ''' </summary>
     Private Sub WriteSencondary()
-        Dim itm As String = ""
-        Dim comboBoxArrayA As String() = ComboBox2.Items.Cast(Of String).ToArray
-        itm = String.Join("|", comboBoxArrayA)
-        WriteINI("Menu", TextBox1.Text, itm, "Secondary.ini")
+        WriteINI("Menu", TextBox1.Text, String.Join("|", ComboBox2.Items.Cast(Of String)), "Secondary.ini")
     End Sub
     ''' <summary>
     ''' Checks top-level names and one level of sub entries. Links are stored by entry name, so a
@@ -243,46 +237,30 @@ Public Class SetFrm
 
             End If
         Next
-        If i > 0 Then
-            Return True
-        Else
-            Return False
-        End If
+        Return i > 0
     End Function
     ''' <summary>
     ''' Returns Nothing when no top-level ToolStripMenuItem has this name. Separators never match.
     ''' </summary>
     Private Function getMenu(ByVal text As String) As ToolStripMenuItem
-        Dim i As Integer
-        Dim t As ToolStripMenuItem
-
         For Each menuItem As ToolStripItem In Form3.ContextMenuStrip1.Items  '只比较第一层
             If TypeOf menuItem Is ToolStripMenuItem AndAlso menuItem.Name = text Then
-                t = CType(menuItem, ToolStripMenuItem) '转换为子菜单
-                i += 1
-                Exit For
-
+                Return CType(menuItem, ToolStripMenuItem) '转换为子菜单
             End If
         Next
-        If i > 0 Then
-            Return t
-        Else
-            Return Nothing
-        End If
+        Return Nothing
     End Function
     ''' <summary>
     ''' Includes separators (named "-") and the two trailing items. Returns Nothing when the menu
     ''' has no items.
     ''' </summary>
     Private Function getMainMenuName() As List(Of String)
-        Dim i As Integer
         Dim t As New List(Of String)
 
         For Each menuItem As ToolStripItem In Form3.ContextMenuStrip1.Items  '只比较第一层
-            i += 1
             t.Add(menuItem.Name)
         Next
-        If i > 0 Then
+        If t.Count > 0 Then
             Return t
         Else
             Return Nothing
@@ -303,8 +281,7 @@ Public Class SetFrm
         Next
         ' If the stored size is not in the list, IndexOf gives -1 and nothing is selected.
         cmbimg.SelectedIndex = cmbimg.Items.IndexOf(idex & "X" & idex)
-        Dim dd As New List(Of String)
-        dd = getMainMenuName()
+        Dim dd As List(Of String) = getMainMenuName()
         ' Drop the two trailing menu items so ComboBox1 matches the user part of the menu one to
         ' one. Delete and insert both rely on this, by index.
         If dd.Count > 2 Then
@@ -314,7 +291,7 @@ Public Class SetFrm
             ComboBox1.Items.AddRange(dd.ToArray)
         End If
 
-        If ReadIntFromINI("Set", "Regcheck", "0", "data.w") = 1 Then
+        If ReadIntFromINI("Set", "Regcheck", 0, "data.w") = 1 Then
             CheckBox2.Checked = True
         End If
 
@@ -524,10 +501,7 @@ Public Class SetFrm
 
         '设置一个字典项的键(enu)的值为列表数据用“|”合并的字符串
         If menuX.ContainsKey(menuName) Then
-            Dim itm As String = ""
-            Dim comboBoxArrayA As String() = ComboBox2.Items.Cast(Of String).ToArray
-            itm = String.Join("|", comboBoxArrayA)
-            menuX(menuName) = itm
+            menuX(menuName) = String.Join("|", ComboBox2.Items.Cast(Of String))
         Else
             If secondMenu.Length > 0 Then menuX.Add(menuName, secondMenu & "|")
         End If
@@ -713,7 +687,6 @@ Public Class SetFrm
         TextBox3.Text = ""
         ' Runs after ComboBox2 has the new name, so menuX gets the full list.
         AddmenuName(ComboBox1.Text)
-        Form3.ContextMenuStrip1 = cms
         ComboBox2.SelectedIndex = -1
         If linkpath.Length > 0 Then
             MsgBox("次级菜单嵌入成功", MsgBoxStyle.Information)
@@ -838,10 +811,8 @@ Public Class SetFrm
     ''' </summary>
     Private Sub WriteMainMenu()
         Dim sl As Integer
-        Dim arr(ComboBox1.Items.Count - 1) As String
         sl = ComboBox1.Items.IndexOf(TextBox1.Text)
-        arr = ComboBox1.Items.Cast(Of String).ToArray
-        IO.File.WriteAllLines(Path.Combine(Application.StartupPath, "Root.ini"), arr, Encoding.Default)
+        IO.File.WriteAllLines(Path.Combine(Application.StartupPath, "Root.ini"), ComboBox1.Items.Cast(Of String).ToArray, Encoding.Default)
         ' Changing the index fires ComboBox1_SelectedIndexChanged, which reloads ComboBox2 and
         ' overwrites TextBox1 and TextBox2.
         ComboBox1.SelectedIndex = sl
