@@ -37,7 +37,7 @@ Public Class SetFrm
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.Link
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles AddMenu.Click
+    Private Sub AddMenu_Click(sender As Object, e As EventArgs) Handles AddMenu.Click
         mainMenu = TextBox1.Text.Trim
         secondMenu = TextBox2.Text.Trim
         linkpath = TextBox3.Text.Trim
@@ -381,7 +381,7 @@ Public Class SetFrm
         End If
 
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delSecondmnu.Click
+    Private Sub delSecondmnu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles delSecondmnu.Click
         mainMenu = TextBox1.Text.Trim
         secondMenu = TextBox2.Text.Trim
         ' Both lists need a selection, because removal looks the entries up by name under the
@@ -442,7 +442,7 @@ Public Class SetFrm
 
 
     End Sub
-    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles delMainmnu.Click
+    Private Sub delMainmnu_Click(sender As Object, e As EventArgs) Handles delMainmnu.Click
         mainMenu = TextBox1.Text.Trim
 
         If ComboBox1.SelectedIndex = -1 OrElse mainMenu.Length = 0 Then
@@ -584,7 +584,7 @@ Public Class SetFrm
 
     End Sub
 
-    Private Sub Button2_Click_1(sender As Object, e As EventArgs) Handles insertSecondmnu.Click
+    Private Sub insertSecondmnu_Click(sender As Object, e As EventArgs) Handles insertSecondmnu.Click
         Dim x1 As String = "1.在主菜单下拉列表中选择包含有次级菜单数据的名称" & vbCrLf & "2.在次级菜单下拉列表中选择要嵌入在上方位置的菜单" & vbCrLf & "3.在次级菜单地方输入新的菜单名称，最后点击嵌入菜单"
 
         mainMenu = TextBox1.Text.Trim
@@ -698,7 +698,7 @@ Public Class SetFrm
     ''' <summary>
     ''' Tag holds "0" when collapsed and "1" when expanded.
     ''' </summary>
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Button1.Tag = IIf(Button1.Tag = "0", "1", "0")
         If Button1.Tag = "1" Then
             Me.Height = 580
@@ -729,14 +729,14 @@ Public Class SetFrm
         Dim sr As New StreamReader(cs)
         Return sr.ReadToEnd
     End Function
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles Button3.Click
+    Private Sub Button3_Click(sender As Object, e As EventArgs) Handles Button3.Click
         ' Shows the About text, decrypted at runtime.
         Const keyin As String = "DN82se+wt4yp3v16jJvmMXy/nqNeylC2F84jY6tpW6MwlQ9vKHYTWRWXzbjquD/pzxAwU175cduTimnN9fKSlg=="
         MsgBox(DecryptDes(keyin, "KEY_HERE", "IV__HERE"), MsgBoxStyle.Information, "关于")
     End Sub
 
 
-    Private Sub Button4_Click_1(sender As Object, e As EventArgs) Handles btnChangePath.Click
+    Private Sub btnChangePath_Click(sender As Object, e As EventArgs) Handles btnChangePath.Click
         mainMenu = TextBox1.Text.Trim
         secondMenu = TextBox2.Text.Trim
         linkpath = TextBox3.Text.Trim
@@ -823,7 +823,7 @@ Public Class SetFrm
     ''' Typed characters found in ValidChars are rejected here. Pasted text skips this, which is why
     ''' the click handlers check IndexOfAny again.
     ''' </summary>
-    Private Sub txtOLDBuildingName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress, TextBox1.KeyPress
+    Private Sub MenuName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress, TextBox1.KeyPress
         e.Handled = ValidChars.IndexOf(e.KeyChar) > -1
     End Sub
 
@@ -855,7 +855,7 @@ Public Class SetFrm
             TextBox2.Text = ""
             TextBox3.Text = ""
             ' Collapses the help panel by toggling it back.
-            If Me.Height > 302 Then Button1_Click_1(Nothing, Nothing)
+            If Me.Height > 302 Then Button1_Click(Nothing, Nothing)
 
         End If
     End Sub
@@ -965,7 +965,7 @@ Public Class SetFrm
             MsgBox("操作失败")
         End Try
     End Sub
-    Private Sub Button2_Click_2(sender As Object, e As EventArgs) Handles Button2.Click
+    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         If ComboBox1.Items.Count = 0 Then
             MessageBox.Show("当前菜单为空", "", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
@@ -1092,7 +1092,7 @@ Public Class SetFrm
         LB.BackColor = SystemColors.Control
     End Sub
 
-    Private Sub Button4_Click_2(sender As Object, e As EventArgs) Handles Button4.Click
+    Private Sub Button4_Click(sender As Object, e As EventArgs) Handles Button4.Click
         Form4.Show()
     End Sub
 
