@@ -156,8 +156,8 @@ Public Class Form3
         For Each a As String In lst
             If a <> "-" Then
                 ' Separators are always kept, even when repeated. Other entries are kept once, and
-                ' only if they contain no character from ValidChars.
-                If Not rtn.Contains(a) AndAlso a.IndexOfAny(ValidChars.ToArray()) = -1 Then
+                ' only if they contain no character from InvalidChars.
+                If Not rtn.Contains(a) AndAlso a.IndexOfAny(InvalidChars.ToArray()) = -1 Then
                     rtn.Add(a)
                 End If
             Else

@@ -19,7 +19,7 @@ Public Module Module1
     ''' Refused in entry names: a name is a file name (its icon), an ini key and part of a
     ''' "|"-joined list.
     ''' </summary>
-    Public ValidChars As String = "\/:*?""<>|="
+    Public InvalidChars As String = "\/:*?""<>|="
 
     Private Function IniPath(file As String) As String
         Return Path.Combine(Application.StartupPath, file)

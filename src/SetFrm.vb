@@ -42,12 +42,11 @@ Public Class SetFrm
         secondMenu = TextBox2.Text.Trim
         linkpath = TextBox3.Text.Trim
 
-        ' ValidChars holds the characters that are refused in names.
-        If mainMenu.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If mainMenu.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("主菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If secondMenu.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If secondMenu.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("次级菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -511,7 +510,7 @@ Public Class SetFrm
         mainMenu = TextBox1.Text.Trim
         linkpath = TextBox3.Text.Trim
 
-        If mainMenu.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If mainMenu.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("主菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -591,11 +590,11 @@ Public Class SetFrm
         secondMenu = TextBox2.Text.Trim
         linkpath = TextBox3.Text.Trim
 
-        If mainMenu.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If mainMenu.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("主菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
-        If secondMenu.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If secondMenu.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("次级菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
@@ -820,11 +819,11 @@ Public Class SetFrm
     End Sub
 
     ''' <summary>
-    ''' Typed characters found in ValidChars are rejected here. Pasted text skips this, which is why
+    ''' Typed characters found in InvalidChars are rejected here. Pasted text skips this, which is why
     ''' the click handlers check IndexOfAny again.
     ''' </summary>
     Private Sub MenuName_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox2.KeyPress, TextBox1.KeyPress
-        e.Handled = ValidChars.IndexOf(e.KeyChar) > -1
+        e.Handled = InvalidChars.IndexOf(e.KeyChar) > -1
     End Sub
 
     Private Sub LinkLabel2_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs)

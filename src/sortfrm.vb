@@ -85,7 +85,7 @@ Public Class sortfrm
             MsgBox("菜单名称不能为空！", MsgBoxStyle.Exclamation)
             Exit Sub
         End If
-        If newName.IndexOfAny(ValidChars.ToArray()) > -1 Then
+        If newName.IndexOfAny(InvalidChars.ToArray()) > -1 Then
             MsgBox("菜单名称存在特殊符号，请重新命名！", MsgBoxStyle.Critical)
             Exit Sub
         End If
