@@ -17,8 +17,7 @@ Public Class Form3
                 Dim ms As New MemoryStream()
                 fs.CopyTo(ms)
                 ms.Position = 0
-                Dim loadedImage = Image.FromStream(ms)
-                Return loadedImage
+                Return Image.FromStream(ms)
             End Using
 
         Catch
