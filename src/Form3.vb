@@ -188,7 +188,6 @@ Public Class Form3
                 End If
             End If
         Next
-        menuLink.Clear()
         ' After this, menuLink holds only links whose key matches an item name now in the menu.
         menuLink = lst
     End Sub
@@ -508,8 +507,7 @@ L1:
                 Dim tmp As Font = Me.ContextMenuStrip1.Font
                 ' Sizes outside 9 to 35 are ignored and the strip keeps its default font.
                 If CSng(zt) >= 9 AndAlso CSng(zt) <= 35 Then
-                    Dim tmpx As Font = New Font(tmp.FontFamily, CSng(zt), tmp.Style)
-                    Me.ContextMenuStrip1.Font = tmpx
+                    Me.ContextMenuStrip1.Font = New Font(tmp.FontFamily, CSng(zt), tmp.Style)
                 End If
             End If
         Catch ex As Exception

@@ -584,7 +584,7 @@ Public Class SetFrm
     End Sub
 
     Private Sub insertSecondmnu_Click(sender As Object, e As EventArgs) Handles insertSecondmnu.Click
-        Dim x1 As String = "1.在主菜单下拉列表中选择包含有次级菜单数据的名称" & vbCrLf & "2.在次级菜单下拉列表中选择要嵌入在上方位置的菜单" & vbCrLf & "3.在次级菜单地方输入新的菜单名称，最后点击嵌入菜单"
+        Dim insertHelp As String = "1.在主菜单下拉列表中选择包含有次级菜单数据的名称" & vbCrLf & "2.在次级菜单下拉列表中选择要嵌入在上方位置的菜单" & vbCrLf & "3.在次级菜单地方输入新的菜单名称，最后点击嵌入菜单"
 
         mainMenu = TextBox1.Text.Trim
         secondMenu = TextBox2.Text.Trim
@@ -603,7 +603,7 @@ Public Class SetFrm
             Exit Sub
         End If
         If ComboBox1.SelectedIndex = -1 AndAlso ComboBox1.Items.Count > 0 Then
-            MsgBox(x1, MsgBoxStyle.Information)
+            MsgBox(insertHelp, MsgBoxStyle.Information)
             Exit Sub
         End If
         If mainMenu = "-" Then
@@ -612,7 +612,7 @@ Public Class SetFrm
             Exit Sub
         End If
         If ComboBox2.SelectedIndex = -1 AndAlso ComboBox2.Items.Count > 0 Then
-            MsgBox(x1, MsgBoxStyle.Information)
+            MsgBox(insertHelp, MsgBoxStyle.Information)
             Exit Sub
         End If
         If secondMenu.Length = 0 Then
@@ -759,7 +759,7 @@ Public Class SetFrm
         End If
         ' A main without subs carries the link itself.
         If ComboBox1.Text <> "-" AndAlso ComboBox2.Items.Count = 0 Then
-            Dim x As ToolStripMenuItem = getMenu(ComboBox1.Text)
+            Dim mnu As ToolStripMenuItem = getMenu(ComboBox1.Text)
             If menuLink.ContainsKey(ComboBox1.Text) Then
                 menuLink(ComboBox1.Text) = linkpath
             Else
@@ -767,8 +767,8 @@ Public Class SetFrm
             End If
             ' Removing before adding keeps exactly one handler attached. RemoveHandler on a
             ' handler that is not attached does nothing.
-            RemoveHandler x.Click, AddressOf Form3.MenuItemClicked
-            AddHandler x.Click, AddressOf Form3.MenuItemClicked
+            RemoveHandler mnu.Click, AddressOf Form3.MenuItemClicked
+            AddHandler mnu.Click, AddressOf Form3.MenuItemClicked
             WriteINI("Links", ComboBox1.Text, linkpath, "link.ini")
             MsgBox("主菜单路径已修改!", MsgBoxStyle.Information, "WMENU")
             Exit Sub '主菜单没有次级菜单
