@@ -37,25 +37,25 @@ Public Class Form3
         main.Clear()
         main.AddRange(ini)
 
-        For Each tmplst As String In ini
-            If tmplst <> "-" Then
-                Dim rft As ToolStripMenuItem = New ToolStripMenuItem(tmplst)
-                rft.Name = tmplst
+        For Each entry As String In ini
+            If entry <> "-" Then
+                Dim entryItem As ToolStripMenuItem = New ToolStripMenuItem(entry)
+                entryItem.Name = entry
 
-                ConMenu.Items.Add(rft)
+                ConMenu.Items.Add(entryItem)
             Else
                 ' A "-" line becomes a separator named "-", not a clickable item.
                 Dim sep As ToolStripSeparator = New ToolStripSeparator()
-                sep.Name = tmplst
+                sep.Name = entry
                 ConMenu.Items.Add(sep)
             End If
         Next
 
         ' Root.ini is rewritten with exactly the lines just read, in the same order.
         Using sw As StreamWriter = New StreamWriter(System.IO.Path.Combine(Application.StartupPath, "Root.ini"), False, Encoding.Default)
-            For Each am As String In ini
+            For Each line As String In ini
 
-                sw.WriteLine(am)
+                sw.WriteLine(line)
 
             Next
 
@@ -67,15 +67,15 @@ Public Class Form3
     '添加3级菜单
     Private Sub AddThreeMenu()
         Dim ConMenu As ContextMenuStrip = Me.ContextMenuStrip1
-        Dim rft As ToolStripMenuItem = New ToolStripMenuItem("设置")
-        rft.Name = "设置"
-        ConMenu.Items.Add(rft)
-        AddHandler rft.Click, AddressOf MenuItemClicked2
+        Dim settingsItem As ToolStripMenuItem = New ToolStripMenuItem("设置")
+        settingsItem.Name = "设置"
+        ConMenu.Items.Add(settingsItem)
+        AddHandler settingsItem.Click, AddressOf MenuItemClicked2
 
-        Dim exit1 As ToolStripMenuItem = New ToolStripMenuItem("退出")
-        exit1.Name = "退出"
-        ConMenu.Items.Add(exit1)
-        AddHandler exit1.Click, AddressOf MenuItemClicked2
+        Dim exitItem As ToolStripMenuItem = New ToolStripMenuItem("退出")
+        exitItem.Name = "退出"
+        ConMenu.Items.Add(exitItem)
+        AddHandler exitItem.Click, AddressOf MenuItemClicked2
     End Sub
 
     '添加一级菜单单击事件
@@ -118,26 +118,26 @@ Public Class Form3
 
                         mkey = Mid(mkey, 1, mkey.Length - 1)
                     End If
-                    Dim tmp = mkey.Split("|"c)
-                    Dim lszx As List(Of String) = mlist(tmp)
+                    Dim names = mkey.Split("|"c)
+                    Dim subNames As List(Of String) = mlist(names)
                     ' The cleaned but untruncated list is stored back into menuX. Only the menu
                     ' text below is cut to 20 characters; the item Name that later selects its link
                     ' keeps the whole name.
-                    menuX.Item(menuItem.Name) = String.Join("|", lszx)
+                    menuX.Item(menuItem.Name) = String.Join("|", subNames)
 
-                    For i As Integer = 0 To lszx.Count - 1
-                        If lszx.Item(i) = "-" Then
+                    For i As Integer = 0 To subNames.Count - 1
+                        If subNames.Item(i) = "-" Then
                             Dim sep As ToolStripSeparator = New ToolStripSeparator()
                             sep.Name = "-"
 
                             menuItem.DropDown.Items.Add(sep)
                         Else
-                            Dim subText As String = lszx.Item(i)
+                            Dim subText As String = subNames.Item(i)
                             If subText.Length > 20 Then
                                 subText = subText.Substring(0, 20)
                             End If
                             Dim subMenuItem As ToolStripMenuItem = New ToolStripMenuItem(subText)
-                            subMenuItem.Name = lszx.Item(i)
+                            subMenuItem.Name = subNames.Item(i)
                             menuItem.DropDown.Items.Add(subMenuItem)
 
 
@@ -294,30 +294,30 @@ Public Class Form3
         Dim menuItem As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
 
         If Not menuItem.HasDropDownItems Then
-            Dim lktmp As String
+            Dim link As String
             ' The link is looked up by item Name, and a missing or empty link only shows a
             ' message.
             If menuLink.ContainsKey(menuItem.Name) Then
 
-                lktmp = menuLink.Item(menuItem.Name)
+                link = menuLink.Item(menuItem.Name)
             Else
-                lktmp = ""
+                link = ""
             End If
-            If lktmp.Length = 0 Then
+            If link.Length = 0 Then
 
                 MessageBox.Show("路径不存在", "WMENU", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, MessageBoxDefaultButton.Button1, MessageBoxOptions.ServiceNotification)
 
                 Exit Sub
             End If
 
-            If PathEx.IsPathFullyQualified(lktmp) Then
+            If PathEx.IsPathFullyQualified(link) Then
 
-                StartFile(lktmp)
+                StartFile(link)
                 Exit Sub
             Else
                 ' A relative link is resolved against the program folder.
-                Dim efile As String = System.IO.Path.Combine(Application.StartupPath, lktmp)
-                StartFile(efile)
+                Dim linkPath As String = System.IO.Path.Combine(Application.StartupPath, link)
+                StartFile(linkPath)
             End If
         End If
     End Sub
@@ -414,17 +414,17 @@ L1:
             ' The first argument is a shortcut dropped onto the program. Its file name is appended
             ' to Root.ini and its full path is stored under Links in link.ini. End then stops the
             ' process before any menu is built, so the entry only appears on the next start.
-            Dim str = My.Application.CommandLineArgs(0)
-            If str IsNot Nothing Then
+            Dim shortcut = My.Application.CommandLineArgs(0)
+            If shortcut IsNot Nothing Then
 
-                Dim sctmp As String = Path.GetFileName(str)
+                Dim shortcutName As String = Path.GetFileName(shortcut)
 
                 Using sw As StreamWriter = New StreamWriter(System.IO.Path.Combine(Application.StartupPath, "Root.ini"), True, Encoding.Default)
 
-                    sw.WriteLine(sctmp)
+                    sw.WriteLine(shortcutName)
                 End Using
-                WriteINI("Links", sctmp, str, "link.ini")
-                MsgBox(str & vbCrLf & "已添加到主菜单文件,重启程序生效！", , Nothing)
+                WriteINI("Links", shortcutName, shortcut, "link.ini")
+                MsgBox(shortcut & vbCrLf & "已添加到主菜单文件,重启程序生效！", , Nothing)
                 End
             End If
 
@@ -432,14 +432,14 @@ L1:
 
 
         '将窗体移动到屏幕外
-        Dim dfs As String 'data.w
+        Dim dataFile As String 'data.w
         ' The form is kept off screen while the menu is built.
         Me.Left = 10000
-        dfs = System.IO.Path.Combine(Application.StartupPath, "data.w")
+        dataFile = System.IO.Path.Combine(Application.StartupPath, "data.w")
 
         Try
 
-            idex = ReadIntFromINI("Set", "Pixel", 16, dfs)
+            idex = ReadIntFromINI("Set", "Pixel", 16, dataFile)
             ' Only 16 to 48 in steps of 4 are accepted, which matches the built-in icons in
             ' ADDIMG. For example, 30 falls back to 16.
             If idex >= 16 And idex <= 48 AndAlso idex Mod 4 = 0 Then
@@ -471,14 +471,14 @@ L1:
         '加载下级菜单
         If Me.ContextMenuStrip1.Items.Count > 0 Then
 
-            Dim ltmp As Dictionary(Of String, String) = ReadiniX("Secondary.ini")
+            Dim secondary As Dictionary(Of String, String) = ReadiniX("Secondary.ini")
             ' Only entries listed in Root.ini (separators skipped) take their sub list from
             ' Secondary.ini. AddMainMenu must fill main first. Sections for names not in Root.ini
             ' are not copied into menuX.
             For i As Integer = 0 To main.Count - 1
                 If Not main(i) = "-" Then
-                    If ltmp.ContainsKey(main(i)) Then
-                        menuX(main(i)) = ltmp(main(i))
+                    If secondary.ContainsKey(main(i)) Then
+                        menuX(main(i)) = secondary(main(i))
                     End If
                 End If
             Next
@@ -502,12 +502,12 @@ L1:
 
 
         Try
-            Dim zt As String = ReadStrFromINI("Set", "FontSize", "data.w")
-            If zt.Length > 0 AndAlso IsNumeric(zt) Then
-                Dim tmp As Font = Me.ContextMenuStrip1.Font
+            Dim fontSize As String = ReadStrFromINI("Set", "FontSize", "data.w")
+            If fontSize.Length > 0 AndAlso IsNumeric(fontSize) Then
+                Dim stripFont As Font = Me.ContextMenuStrip1.Font
                 ' Sizes outside 9 to 35 are ignored and the strip keeps its default font.
-                If CSng(zt) >= 9 AndAlso CSng(zt) <= 35 Then
-                    Me.ContextMenuStrip1.Font = New Font(tmp.FontFamily, CSng(zt), tmp.Style)
+                If CSng(fontSize) >= 9 AndAlso CSng(fontSize) <= 35 Then
+                    Me.ContextMenuStrip1.Font = New Font(stripFont.FontFamily, CSng(fontSize), stripFont.Style)
                 End If
             End If
         Catch ex As Exception
