@@ -254,13 +254,13 @@ Public Class SetFrm
     ''' has no items.
     ''' </summary>
     Private Function getMainMenuName() As List(Of String)
-        Dim t As New List(Of String)
+        Dim names As New List(Of String)
 
         For Each menuItem As ToolStripItem In Form3.ContextMenuStrip1.Items  '只比较第一层
-            t.Add(menuItem.Name)
+            names.Add(menuItem.Name)
         Next
-        If t.Count > 0 Then
-            Return t
+        If names.Count > 0 Then
+            Return names
         Else
             Return Nothing
         End If
@@ -280,14 +280,14 @@ Public Class SetFrm
         Next
         ' If the stored size is not in the list, IndexOf gives -1 and nothing is selected.
         cmbimg.SelectedIndex = cmbimg.Items.IndexOf(idex & "X" & idex)
-        Dim dd As List(Of String) = getMainMenuName()
+        Dim mainNames As List(Of String) = getMainMenuName()
         ' Drop the two trailing menu items so ComboBox1 matches the user part of the menu one to
         ' one. Delete and insert both rely on this, by index.
-        If dd.Count > 2 Then
-            dd.RemoveAt(dd.Count - 1)
-            dd.RemoveAt(dd.Count - 1)
+        If mainNames.Count > 2 Then
+            mainNames.RemoveAt(mainNames.Count - 1)
+            mainNames.RemoveAt(mainNames.Count - 1)
 
-            ComboBox1.Items.AddRange(dd.ToArray)
+            ComboBox1.Items.AddRange(mainNames.ToArray)
         End If
 
         If ReadIntFromINI("Set", "Regcheck", 0, "data.w") = 1 Then
@@ -345,21 +345,21 @@ Public Class SetFrm
         TextBox2.Text = ""
         ComboBox2.Items.Clear()
 
-        Dim temp As String()
-        Dim temps As String = ""
+        Dim subNames As String()
+        Dim subList As String = ""
         If menuX.ContainsKey(ComboBox1.Text) Then
-            temps = menuX(ComboBox1.Text)
+            subList = menuX(ComboBox1.Text)
             ' Strip the trailing bar that AddmenuName leaves on new keys ("Docs|" becomes "Docs"),
             ' so Split does not yield an empty last item.
-            If Strings.Right(temps, 1) = "|" Then
-                temps = Mid(temps, 1, temps.Length - 1)
+            If Strings.Right(subList, 1) = "|" Then
+                subList = Mid(subList, 1, subList.Length - 1)
 
             End If
-            temp = temps.Split("|"c)
+            subNames = subList.Split("|"c)
             ' Splitting an empty string still gives one empty element, so nothing is added when
-            ' temps is empty.
-            If temps.Length > 0 Then
-                ComboBox2.Items.AddRange(temp)
+            ' subList is empty.
+            If subList.Length > 0 Then
+                ComboBox2.Items.AddRange(subNames)
                 TextBox3.Text = ""
             End If
         ElseIf menuLink.ContainsKey(ComboBox1.Text) Then
@@ -459,7 +459,7 @@ Public Class SetFrm
         If MessageBox.Show("确定要移除该主菜单吗？", "移除菜单", MessageBoxButtons.OKCancel) = DialogResult.Cancel Then
             Exit Sub
         End If
-        Dim sl As Integer = ComboBox1.SelectedIndex
+        Dim index As Integer = ComboBox1.SelectedIndex
         With Form3.ContextMenuStrip1 '移除菜单
             menuX.Remove(ComboBox1.Text)
             ' The links of the main and of its subs go with them.
@@ -469,8 +469,8 @@ Public Class SetFrm
             Next
             ' The same index is removed from the menu and from ComboBox1. This only works while
             ' the two stay aligned.
-            .Items.RemoveAt(sl)
-            ComboBox1.Items.RemoveAt(sl)
+            .Items.RemoveAt(index)
+            ComboBox1.Items.RemoveAt(index)
             ComboBox2.Items.Clear()
             ' When the last main is removed, Root.ini is overwritten with one empty line instead
             ' of a list.
@@ -647,17 +647,17 @@ Public Class SetFrm
                         End If
 
                     Else
-                        Dim nmu As New ToolStripMenuItem
-                        nmu.Name = secondMenu
-                        nmu.Text = secondMenu
+                        Dim subItem As New ToolStripMenuItem
+                        subItem.Name = secondMenu
+                        subItem.Text = secondMenu
                         If itemSelect = -1 OrElse ComboBox2.Items.Count = 0 Then
-                            mnu.DropDown.Items.Add(nmu)
+                            mnu.DropDown.Items.Add(subItem)
                         Else
-                            mnu.DropDown.Items.Insert(itemSelect, nmu)
+                            mnu.DropDown.Items.Insert(itemSelect, subItem)
                         End If
 
-                        AddPNG(nmu)
-                        AddHandler nmu.Click, AddressOf Form3.MenuItemClicked
+                        AddPNG(subItem)
+                        AddHandler subItem.Click, AddressOf Form3.MenuItemClicked
 
                     End If
                     If itemSelect = -1 OrElse ComboBox2.Items.Count = 0 Then
@@ -809,12 +809,12 @@ Public Class SetFrm
     ''' entry named in TextBox1. If the name is not found, the index is -1 and the selection clears.
     ''' </summary>
     Private Sub WriteMainMenu()
-        Dim sl As Integer
-        sl = ComboBox1.Items.IndexOf(TextBox1.Text)
+        Dim index As Integer
+        index = ComboBox1.Items.IndexOf(TextBox1.Text)
         IO.File.WriteAllLines(Path.Combine(Application.StartupPath, "Root.ini"), ComboBox1.Items.Cast(Of String).ToArray, Encoding.Default)
         ' Changing the index fires ComboBox1_SelectedIndexChanged, which reloads ComboBox2 and
         ' overwrites TextBox1 and TextBox2.
-        ComboBox1.SelectedIndex = sl
+        ComboBox1.SelectedIndex = index
 
     End Sub
 
@@ -928,27 +928,27 @@ Public Class SetFrm
     ''' </summary>
     Private Sub 开机启动1(runname As String, add As Boolean)
         Dim fname As String = IO.Path.GetTempFileName()
-        Dim t As String
+        Dim runLine As String
         Dim filepath As String = Application.ExecutablePath
         ' .reg string values escape backslashes, so C:\App\w.exe becomes C:\\App\\w.exe. The path
         ' is also wrapped in escaped quotes.
         filepath = filepath.Replace("\", "\\")
         If add Then
-            t = """" & runname & """=" & """\""" & filepath & "\"""""
+            runLine = """" & runname & """=" & """\""" & filepath & "\"""""
             Using file As New StreamWriter(fname, False, Encoding.Default)
                 file.WriteLine("Windows Registry Editor Version 5.00")
                 file.WriteLine()
                 file.WriteLine("[HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run]")
-                file.WriteLine(t)
+                file.WriteLine(runLine)
             End Using
         Else
             ' In .reg syntax, "=-" deletes the named value.
-            t = """" & runname & """=-"
+            runLine = """" & runname & """=-"
             Using file As New StreamWriter(fname, False, Encoding.Default)
                 file.WriteLine("Windows Registry Editor Version 5.00")
                 file.WriteLine()
                 file.WriteLine("[HKEY_CURRENT_USER\SOFTWARE\Microsoft\Windows\CurrentVersion\Run]")
-                file.WriteLine(t)
+                file.WriteLine(runLine)
             End Using
         End If
 
