@@ -439,19 +439,19 @@ L1:
 
         Try
 
-            idex = ReadIntFromINI("Set", "Pixel", 16, dataFile)
+            pixelSize = ReadIntFromINI("Set", "Pixel", 16, dataFile)
             ' Only 16 to 48 in steps of 4 are accepted, which matches the built-in icons in
             ' ADDIMG. For example, 30 falls back to 16.
-            If idex >= 16 And idex <= 48 AndAlso idex Mod 4 = 0 Then
-                menuPngsize = idex
-                Me.ContextMenuStrip1.ImageScalingSize = New Size(idex, idex)
+            If pixelSize >= 16 And pixelSize <= 48 AndAlso pixelSize Mod 4 = 0 Then
+                menuPngsize = pixelSize
+                Me.ContextMenuStrip1.ImageScalingSize = New Size(pixelSize, pixelSize)
             Else
-                idex = 16
+                pixelSize = 16
                 menuPngsize = 16
                 Me.ContextMenuStrip1.ImageScalingSize = New Size(16, 16)
             End If
         Catch
-            idex = 16
+            pixelSize = 16
             menuPngsize = 16
             Me.ContextMenuStrip1.ImageScalingSize = New Size(16, 16)
         End Try

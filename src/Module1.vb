@@ -10,7 +10,7 @@ Public Module Module1
     Public menuX As New Dictionary(Of String, String)
     ''' <summary>An entry's name to its path (link.ini, [Links]).</summary>
     Public menuLink As New Dictionary(Of String, String)
-    Public idex As Integer
+    Public pixelSize As Integer
     Public menuPngsize As Integer
     Public zoomPng As Boolean
     Public sortMenu As Boolean

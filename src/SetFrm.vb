@@ -279,7 +279,7 @@ Public Class SetFrm
             cmbimg.Items.Add(i & "X" & i)
         Next
         ' If the stored size is not in the list, IndexOf gives -1 and nothing is selected.
-        cmbimg.SelectedIndex = cmbimg.Items.IndexOf(idex & "X" & idex)
+        cmbimg.SelectedIndex = cmbimg.Items.IndexOf(pixelSize & "X" & pixelSize)
         Dim mainNames As List(Of String) = getMainMenuName()
         ' Drop the two trailing menu items so ComboBox1 matches the user part of the menu one to
         ' one. Delete and insert both rely on this, by index.
@@ -870,20 +870,20 @@ Public Class SetFrm
     Private Sub cmbimg_SelectionChangeCommitted(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbimg.SelectionChangeCommitted
         ' Takes the first two characters, e.g. "16X16" gives "16". This works because every listed
         ' size is two digits.
-        idex = cmbimg.Text.Substring(0, 2)
-        menuPngsize = idex
+        pixelSize = cmbimg.Text.Substring(0, 2)
+        menuPngsize = pixelSize
         ' In zoom mode only the scaling size changes. Otherwise the images are also reloaded
         ' through Form3.
         If zoomPng Then
-            Form3.ContextMenuStrip1.ImageScalingSize = New Size(idex, idex)
+            Form3.ContextMenuStrip1.ImageScalingSize = New Size(pixelSize, pixelSize)
         Else
-            Form3.ContextMenuStrip1.ImageScalingSize = New Size(idex, idex)
+            Form3.ContextMenuStrip1.ImageScalingSize = New Size(pixelSize, pixelSize)
             Form3.ADDIMG()
             Form3.ADDDropDownIMG()
 
         End If
         ' Saved only when a size is actually selected.
-        If cmbimg.SelectedIndex > -1 Then WriteINI("Set", "Pixel", idex, "data.w")
+        If cmbimg.SelectedIndex > -1 Then WriteINI("Set", "Pixel", pixelSize, "data.w")
     End Sub
 
     ''' <summary>
