@@ -119,7 +119,7 @@ Public Class Form3
                         mkey = Mid(mkey, 1, mkey.Length - 1)
                     End If
                     Dim names = mkey.Split("|"c)
-                    Dim subNames As List(Of String) = mlist(names)
+                    Dim subNames As List(Of String) = DistinctEntries(names)
                     ' The cleaned but untruncated list is stored back into menuX. Only the menu
                     ' text below is cut to 20 characters; the item Name that later selects its link
                     ' keeps the whole name.
@@ -150,7 +150,7 @@ Public Class Form3
     End Sub
 
     '菜单去重
-    Private Function mlist(lst As String()) As List(Of String)
+    Private Function DistinctEntries(lst As String()) As List(Of String)
         Dim rtn As New List(Of String)
         For Each a As String In lst
             If a <> "-" Then
@@ -491,7 +491,7 @@ L1:
             ' handled by MenuItemClicked2 alone.
             AddClickEvent()
             ' This rewrites Secondary.ini from menuX, so the file keeps only the entries that
-            ' matched Root.ini and the lists that mlist cleaned.
+            ' matched Root.ini and the lists that DistinctEntries cleaned.
             WriteSecondini()
         End If
         menuLink = ReadiniX("link.ini")
