@@ -310,12 +310,12 @@ Public Class SetFrm
     ''' </summary>
     Private Sub zhucebiao()
         Dim key As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("*\shell")
-        Dim w As Integer
+        Dim entryCount As Integer
         Dim hasKey As RegistryKey = key.OpenSubKey("WMENU")
         If IsNothing(hasKey) Then
-            w = 0
+            entryCount = 0
         Else
-            w = 1
+            entryCount = 1
             CheckBox2.Checked = True
         End If
 
@@ -324,14 +324,14 @@ Public Class SetFrm
         Dim key2 As RegistryKey = My.Computer.Registry.ClassesRoot.CreateSubKey("Directory\shell")
         Dim hasKey2 As RegistryKey = key2.OpenSubKey("WMENU")
         If IsNothing(hasKey2) Then
-            ' w = 1 here means only the file entry exists.
-            If w = 1 Then
+            ' entryCount = 1 here means only the file entry exists.
+            If entryCount = 1 Then
                 ADDDirReg()
             End If
         Else
-            w += 1
-            ' w = 1 here means only the folder entry exists.
-            If w = 1 Then
+            entryCount += 1
+            ' entryCount = 1 here means only the folder entry exists.
+            If entryCount = 1 Then
                 ADDFileReg()
             End If
             CheckBox2.Checked = True
